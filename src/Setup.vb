@@ -247,7 +247,7 @@ Public Class Setup
     Private Function GetGeofimProj(projpath As String) As String
         ' This returns the last path segment, which names the project files. Example: "...\proj1"
         ' gives "proj1.mes" and "proj1.txt".
-        Return projpath.Substring(projpath.LastIndexOf("\") + 1)
+        Return projpath.Substring(projpath.LastIndexOf(Path.DirectorySeparatorChar) + 1)
     End Function
 
     ''' <summary>
