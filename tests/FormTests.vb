@@ -91,18 +91,18 @@ Public Class FormTests
     <Fact>
     Public Sub MemoryOutsideRulesKeepsFocus()
         Using ui As New Ui, f = Open()
+            Dim leave = Function(entry As String)
+                            f.txtRAM.Text = entry
+                            f.txtRAM.Focus()
+                            f.txtLicNum.Focus()
+                            Return f.ActiveControl
+                        End Function
             For Each entry In {"abc", "7", "16001"}
-                f.txtRAM.Text = entry
-                f.txtRAM.Focus()
-                f.txtLicNum.Focus()
-                Assert.Same(f.txtRAM, f.ActiveControl)
+                Assert.Same(f.txtRAM, leave(entry))
             Next
-            Ui.WaitFor(Function() ui.Captions.Count = 3)
+            Assert.Equal(3, ui.Captions.Count)
             For Each entry In {"8", "16000", ""}
-                f.txtRAM.Text = entry
-                f.txtRAM.Focus()
-                f.txtLicNum.Focus()
-                Assert.Same(f.txtLicNum, f.ActiveControl)
+                Assert.Same(f.txtLicNum, leave(entry))
             Next
             Assert.Equal(3, ui.Captions.Count)
         End Using
