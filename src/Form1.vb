@@ -149,7 +149,7 @@ Public Class Form1
                 MsgBox("Bitte eine gültige Zahl eingeben!", MsgBoxStyle.Exclamation, "PCGEOFIM Setup")
                 e.Cancel = True
             Else
-                If (CInt(Me.txtRAM.Text) > 16000 Or CInt(Me.txtRAM.Text) < 8) Then
+                If (CDbl(Me.txtRAM.Text) > 16000 Or CDbl(Me.txtRAM.Text) < 8) Then
                     MsgBox("Bitte eine Zahl zwischen 8 und 16000 eingeben!", MsgBoxStyle.Exclamation, "PCGEOFIM Setup")
                     e.Cancel = True
                 End If

@@ -30,9 +30,9 @@ Public Class Setup
                 gpath = New DirectoryInfo(p)
             End If
         End If
-        ' This comparison is case-sensitive, so a folder ending in "PCGEOFIM" still gets
+        ' This comparison ignores case, so a folder ending in "PCGEOFIM" gets no second
         ' "pcgeofim" appended.
-        If Not gpath.FullName.EndsWith("pcgeofim") Then
+        If Not gpath.FullName.EndsWith("pcgeofim", StringComparison.OrdinalIgnoreCase) Then
             Return New DirectoryInfo(Path.Combine(gpath.FullName, "pcgeofim"))
         Else
             Return gpath
@@ -175,18 +175,18 @@ Public Class Setup
                     st = New StreamWriter(Path.Combine(projdir.FullName, "geofim.cmd"), False, encoding:=acs)
                     st.WriteLine("@echo off")
                     If BitVersion = 32 Then
-                        st.WriteLine(String.Format("start {0}", Path.Combine(goalpath.FullName, "geofim.exe")))
+                        st.WriteLine(String.Format("start """" ""{0}""", Path.Combine(goalpath.FullName, "geofim.exe")))
                     Else
-                        st.WriteLine(String.Format("start {0}", Path.Combine(goalpath.FullName, "geofim64.exe")))
+                        st.WriteLine(String.Format("start """" ""{0}""", Path.Combine(goalpath.FullName, "geofim64.exe")))
                     End If
                     st.Close()
 
                     st = New StreamWriter(Path.Combine(projdir.FullName, "pcgeofim.cmd"), False, encoding:=acs)
                     st.WriteLine("@echo off")
                     If BitVersion = 32 Then
-                        st.WriteLine(String.Format("start {0}", Path.Combine(goalpath.FullName, "pcgeofim.exe")))
+                        st.WriteLine(String.Format("start """" ""{0}""", Path.Combine(goalpath.FullName, "pcgeofim.exe")))
                     Else
-                        st.WriteLine(String.Format("start {0}", Path.Combine(goalpath.FullName, "pcgeofim64.exe")))
+                        st.WriteLine(String.Format("start """" ""{0}""", Path.Combine(goalpath.FullName, "pcgeofim64.exe")))
                     End If
                     st.Close()
                 End If

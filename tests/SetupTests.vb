@@ -5,7 +5,7 @@ Imports System.Threading
 Public Class SetupTests
     Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly source As String = Path.Combine(root, "dist", "pcgeofim")
-    Private ReadOnly target As String = Path.Combine(root, "ziel", "pcgeofim")
+    Private ReadOnly target As String = Path.Combine(root, "mein ziel", "pcgeofim")
     Private ReadOnly reports As New List(Of String)
 
     Sub New()
@@ -56,8 +56,8 @@ Public Class SetupTests
             Assert.Contains("catpro    " & Path.Combine(dir, proj & ".mes"), filname)
             Assert.Contains("geofim    " & Path.Combine(dir, proj & ".txt"), filname)
             Assert.Contains("memory    2048", filname)
-            Assert.Contains("start " & Path.Combine(target, "geofim64.exe"), File.ReadAllText(Path.Combine(dir, "geofim.cmd")))
-            Assert.Contains("start " & Path.Combine(target, "pcgeofim64.exe"), File.ReadAllText(Path.Combine(dir, "pcgeofim.cmd")))
+            Assert.Contains("start """" """ & Path.Combine(target, "geofim64.exe") & """", File.ReadAllText(Path.Combine(dir, "geofim.cmd")))
+            Assert.Contains("start """" """ & Path.Combine(target, "pcgeofim64.exe") & """", File.ReadAllText(Path.Combine(dir, "pcgeofim.cmd")))
         Next
         For Each plain In {"doku", "database"}
             Assert.Equal({Path.Combine(target, plain, "d.txt")}, Directory.GetFileSystemEntries(Path.Combine(target, plain)))
